@@ -1,0 +1,290 @@
+Imports WiimoteLib
+
+Public Class Llabel
+
+    'Viiモート
+    Dim wm As Wiimote
+
+    Dim gX As Double
+    Dim Ymax As Double
+
+    Dim SwingFlip As Boolean
+
+    Dim LEDState As Integer
+    Dim ZAccel As Single
+
+    Private SQ As ArrayList
+    Const SAMPLE_MAX As Integer = 10
+
+    Dim rotateRad As Double
+    Dim rotateDeg As Integer
+    Dim dSize As Double
+    Dim dSQ As ArrayList
+
+    Dim avPA As ArrayList
+    Dim avRA As ArrayList
+
+    Dim rP As Integer
+    Dim rR As Integer
+    Dim outputFlag() As Boolean
+    Dim bupFlag() As Boolean
+
+    Dim b As Bitmap
+    Dim g As Graphics
+
+    Dim DoubleIR_State As Boolean
+    Dim SingleIR_State As Boolean
+    Dim StartIRLen As Double
+    Dim StartIRPos As Point
+    Dim StartIRRotate As Double
+
+    Dim imageZoom As Double, imageZoomBup As Double
+    Dim ImagePos As Point, ImagePosBup As Point
+    Dim ImageRotate As Double, ImageRotateBup As Double
+
+    Dim OldFlamePoint As Point
+    Dim InertialDeltaPoint As Point
+    Dim DECELERATION As Double
+    Dim MIN_DELTA As Integer
+
+    Dim OldFlameRotate As Double
+    Dim InertialDeltaRotate As Double
+    Dim ROTATE_DECELERATION As Double
+    Dim ROTATE_MIN_DELTA As Double
+
+    Dim OldFlameZoom As Double
+    Dim InertialDeltaZoom As Double
+    Dim ZOOM_DECELERATION As Double
+    Dim ZOOM_MIN_DELTA As Double
+
+    Dim InertialMode As Boolean
+    Dim InertialButton As Boolean
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        AddHandler wm.WiimoteChanged, AddressOf wm_WiimoteChanged
+        AddHandler wm.WiimoteExtensionChanged, AddressOf wm_WiimoteExtensionChanged
+
+        ' b must already hold a bitmap before this runs.
+        g = Graphics.FromImage(b)
+
+        wm.Connect()
+        wm.SetReportType(Wiimote.InputReport.IRAccel, True)
+
+        wm.SetLEDs(False, False, False, False)
+    End Sub
+    ' update app for extension change
+    Private Delegate Sub UpdateExtensionChangedDelegate(ByVal args As WiimoteExtensionChangedEventArgs)
+    Private Sub UpdateExtensionChanged(ByVal args As WiimoteExtensionChangedEventArgs)
+        If args.Inserted Then
+            ' With an extension inserted, the report type also carries extension data. Removing it
+            ' goes back to IR plus acceleration.
+            wm.SetReportType(Wiimote.InputReport.IRExtensionAccel, True)
+        Else
+            wm.SetReportType(Wiimote.InputReport.IRAccel, True)
+        End If
+    End Sub
+    ' receive state changed updates
+    Private Sub wm_WiimoteChanged(ByVal sender As Object, ByVal args As WiimoteChangedEventArgs)
+        ' update UI
+        BeginInvoke(New UpdateWiimoteStateDelegate(AddressOf UpdateWiimoteState), args)
+    End Sub
+    ' extension changed updates
+    Private Delegate Sub UpdateWiimoteStateDelegate(ByVal args As WiimoteChangedEventArgs)
+    Private Sub wm_WiimoteExtensionChanged(ByVal sender As Object, ByVal args As WiimoteExtensionChangedEventArgs)
+        ' update UI
+        BeginInvoke(New UpdateExtensionChangedDelegate(AddressOf UpdateExtensionChanged), args)
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+
+        ' Records the current Z acceleration as the level reference.
+        gX = ZAccel
+
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+
+        DxLib_VB.Dx_Init()
+
+        DxLib_VB.Dx_SetGraphMode(800, 600, 32)
+
+        DxLib_VB.Dx_ChangeWindowMode(0)
+
+        ' Drawing goes to the back buffer and only appears at ScreenFlip, so a half-drawn frame is
+        ' never shown.
+        DxLib_VB.Dx_SetDrawScreen(DxLib_VB.DX_SCREEN_BACK)
+
+        DxLib_VB.Dx_SetDrawBlendMode(0, 128)
+
+        '描画するグラフィックハンドル
+        Dim HGraph
+        Dim GraphHandle, MovHandle, SprHandle, InerHandle As Integer
+        GraphHandle = DxLib_VB.Dx_LoadGraph("img2.png")
+        MovHandle = DxLib_VB.Dx_LoadGraph("mov.wmv")
+        SprHandle = DxLib_VB.Dx_LoadGraph("spr.jpg")
+        InerHandle = DxLib_VB.Dx_LoadGraph("inertial.png")
+
+        '画像データを代入
+        HGraph = SprHandle
+
+        DxLib_VB.Dx_ChangeFontType(3)
+        DxLib_VB.Dx_SetFontSize(25)
+
+        ' This loop never returns on its own and runs on the form's thread. DoEvents keeps the
+        ' form and the queued remote updates running between frames.
+        Do While True
+
+            System.Windows.Forms.Application.DoEvents()
+
+            '不透明度を255にする
+            DxLib_VB.Dx_SetDrawBright(255)
+
+            'ドロードスクリーンをクリア
+            DxLib_VB.Dx_ClsDrawScreen(0)
+
+            ' Each inertia step runs only while the matching tracking is lost. Movement coasts
+            ' only with no IR point found, and rotation and zoom coast whenever the second point
+            ' is missing.
+            If InertialMode Then
+                If Not wm.WiimoteState.IRState.Found1 And Not wm.WiimoteState.IRState.Found2 Then
+                    ImagePos += InertialDeltaPoint
+                    If Math.Abs(InertialDeltaPoint.X) > MIN_DELTA Then
+                        ' The product is stored back into an Integer, so it is rounded. With a
+                        ' factor of 0.9, a delta of 10 becomes 9. The delta drops to zero once its
+                        ' size is at or below MIN_DELTA.
+                        InertialDeltaPoint.X = InertialDeltaPoint.X * DECELERATION
+                    Else
+                        InertialDeltaPoint.X = 0
+                    End If
+                    If Math.Abs(InertialDeltaPoint.Y) > MIN_DELTA Then
+                        InertialDeltaPoint.Y = InertialDeltaPoint.Y * DECELERATION
+                    Else
+                        InertialDeltaPoint.Y = 0
+                    End If
+                End If
+
+                If Not wm.WiimoteState.IRState.Found2 Then
+                    ImageRotate += InertialDeltaRotate
+                    If Math.Abs(InertialDeltaRotate) > ROTATE_MIN_DELTA Then
+                        InertialDeltaRotate = InertialDeltaRotate * ROTATE_DECELERATION
+                    Else
+                        InertialDeltaRotate = 0.0
+                    End If
+                End If
+
+                If Not wm.WiimoteState.IRState.Found2 Then
+                    imageZoom += InertialDeltaZoom
+                    ' Only a positive zoom delta above ZOOM_MIN_DELTA keeps decaying. Any negative
+                    ' delta is applied once and then cleared.
+                    If InertialDeltaZoom > ZOOM_MIN_DELTA Then
+                        InertialDeltaZoom = InertialDeltaZoom * ZOOM_DECELERATION
+                    Else
+                        InertialDeltaZoom = 0.0
+                    End If
+                End If
+
+            End If
+            DxLib_VB.Dx_DrawRotaGraph(ImagePos.X, ImagePos.Y, imageZoom, ImageRotate, HGraph, 0, 0)
+
+            If wm.WiimoteState.ButtonState.B Then
+                Dim x As Integer
+                Dim y As Integer
+                x = 20
+                y = 20
+                ' The angle is padded to two digits, so 5 shows as "05".
+                DxLib_VB.Dx_DrawString(x, y, "ただいま " & rotateDeg.ToString("00") & " 度♪", DxLib_VB.Dx_RGB(255, 255, 255))
+            End If
+
+            If wm.WiimoteState.ButtonState.A Then
+                Dim x As Integer
+                Dim y As Integer
+                x = 20
+                y = 50
+                DxLib_VB.Dx_DrawString(x, y, "巫女♪", DxLib_VB.Dx_RGB(255, 64, 64))
+            End If
+
+            ' PlayMovieToGraph is called again on every frame while Home is held.
+            If wm.WiimoteState.ButtonState.Home Then
+                '表示するムービーをセット
+                HGraph = MovHandle
+                DxLib_VB.Dx_PlayMovieToGraph(HGraph)
+            End If
+            If wm.WiimoteState.ButtonState.Plus Then
+                '画像データを代入
+                HGraph = GraphHandle
+            End If
+            If wm.WiimoteState.ButtonState.Minus Then
+                '画像データを代入
+                HGraph = SprHandle
+            End If
+            If wm.WiimoteState.ButtonState.Two Then
+                DxLib_VB.Dx_PauseMovieToGraph(HGraph)
+            End If
+            If InertialMode Then
+                DxLib_VB.Dx_DrawGraph(0, 20, InerHandle, -1)
+            End If
+
+            '現在まで描画した内容を画面に反映
+            DxLib_VB.Dx_ScreenFlip()
+
+            ' Each frame waits about 25 ms, so the loop runs at no more than about 40 frames per
+            ' second.
+            DxLib_VB.Dx_WaitTimer(25)
+
+            ' End stops the whole process, not just the viewer.
+            If DxLib_VB.Dx_CheckHitKey(16) = 1 Then
+                End
+            End If
+
+            If DxLib_VB.Dx_CheckHitKey(25) = 1 Then
+                DxLib_VB.Dx_PlayMusic("test.mp3", 1)
+            End If
+
+            If DxLib_VB.Dx_CheckHitKey(31) = 1 Then
+                DxLib_VB.Dx_StopMusic()
+            End If
+
+            ' Keeps this frame's position, rotation and zoom as the previous-frame values.
+            OldFlamePoint = ImagePos
+            OldFlameRotate = ImageRotate
+            OldFlameZoom = imageZoom
+
+        Loop
+
+
+    End Sub
+
+    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
+        wm.SetRumble(CheckBox1.Checked)
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+
+        ' Exit Do makes this run once per click. LEDState cycles 1 to 4 and wraps from 4 back to
+        ' 1, and it starts at 0, so the first click lights LED 1.
+        Do While True
+            If LEDState = 4 Then
+                LEDState = 1
+            Else
+                LEDState += 1
+            End If
+
+            ' Index 0 is unused, and exactly one of indices 1 to 4 ends up True.
+            Dim LEDFlag(4) As Boolean
+
+            For i As Integer = 1 To 4
+                If i = LEDState Then
+                    LEDFlag(i) = True
+                Else
+                    LEDFlag(i) = False
+                End If
+            Next
+
+            wm.SetLEDs(LEDFlag(1), LEDFlag(2), LEDFlag(3), LEDFlag(4))
+            System.Windows.Forms.Application.DoEvents()
+            Exit Do
+        Loop
+
+    End Sub
+
+End Class
