@@ -308,7 +308,7 @@ Module DxLib_VB
     ''' system code page may not reach the native side intact.
     ''' </summary>
     Public Declare Function Dx_LoadGraphScreen Lib "kdl.dll" (ByVal x As Integer, ByVal y As Integer, ByRef FileName As String, ByVal TransFlag As Integer) As Integer
-    Public Declare Function Dx_LoadGraph Lib "kdl.dll" (ByRef FileName As String) As Integer
+    Public Declare Function Dx_LoadGraph Lib "kdl.dll" (<MarshalAs(UnmanagedType.LPStr)> ByRef FileName As String) As Integer
     Public Declare Function Dx_MakeGraph Lib "kdl.dll" (ByVal SizeX As Integer, ByVal SizeY As Integer) As Integer
     Public Declare Function Dx_DrawGraph Lib "kdl.dll" (ByVal x As Integer, ByVal y As Integer, ByVal GrHandle As Integer, ByVal TransFlag As Integer) As Integer
     Public Declare Function Dx_DrawTurnGraph Lib "kdl.dll" (ByVal x As Integer, ByVal y As Integer, ByVal GrHandle As Integer, ByVal TransFlag As Integer) As Integer
@@ -333,7 +333,7 @@ Module DxLib_VB
     Public Declare Function Dx_SetTransrgbColor Lib "kdl.dll" (ByVal Red As Integer, ByVal Green As Integer, ByVal Blue As Integer) As Integer
     Public Declare Function Dx_LoadBlendGraph Lib "kdl.dll" (ByRef FileName As String) As Integer
     Public Declare Function Dx_DrawBlendGraph Lib "kdl.dll" (ByVal x As Integer, ByVal y As Integer, ByVal GrHandle As Integer, ByVal TransFlag As Integer, ByVal BlendGraph As Integer, ByVal BorderParam As Integer, ByVal BorderRange As Integer) As Integer
-    Public Declare Function Dx_DrawString Lib "kdl.dll" (ByVal x As Integer, ByVal y As Integer, ByRef Str As String, ByVal rgbColor As Integer) As Integer
+    Public Declare Function Dx_DrawString Lib "kdl.dll" (ByVal x As Integer, ByVal y As Integer, <MarshalAs(UnmanagedType.LPStr)> ByRef Str As String, ByVal rgbColor As Integer) As Integer
     ''' <summary>
     ''' The native side receives the ANSI-converted bytes. For double-byte characters their count
     ''' differs from String.Length, so a StrLen taken from .Length does not match the byte length
@@ -406,7 +406,7 @@ Module DxLib_VB
     Public Declare Function Dx_SetPanSoundMem Lib "kdl.dll" (ByVal PanPal As Integer, ByVal SoundHandle As Integer) As Integer
     Public Declare Function Dx_ChangeVolumeSoundMem Lib "kdl.dll" (ByVal VolumePal As Integer, ByVal SoundHandle As Integer) As Integer
     Public Declare Function Dx_SetFrequencySoundMem Lib "kdl.dll" (ByVal FrequencyPal As Integer, ByVal SoundHandle As Integer) As Integer
-    Public Declare Function Dx_PlayMusic Lib "kdl.dll" (ByRef FileName As String, ByVal PlayType As Integer) As Integer
+    Public Declare Function Dx_PlayMusic Lib "kdl.dll" (<MarshalAs(UnmanagedType.LPStr)> ByRef FileName As String, ByVal PlayType As Integer) As Integer
     Public Declare Function Dx_CheckMusic Lib "kdl.dll" () As Integer
     Public Declare Function Dx_StopMusic Lib "kdl.dll" () As Integer
     Public Declare Function Dx_SetVolumeMusic Lib "kdl.dll" (ByVal Volume As Integer) As Integer
