@@ -70,6 +70,13 @@ Public Class ChildProgram
         Process.BeginErrorReadLine()
     End Sub
 
+    Public Sub Send(ByVal ParamArray lines() As String)
+        For Each line As String In lines
+            Process.StandardInput.WriteLine(line)
+        Next
+        Process.StandardInput.Flush()
+    End Sub
+
     Private Sub Received(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
         If e.Data Is Nothing Then Return
         SyncLock lines
