@@ -3,7 +3,6 @@
 ' space-separated optional fields (accel=X,Y,Z buttons=A+B battery=N ir1=X,Y ir2=X,Y ext=1).
 ' SetLEDs, SetRumble and SetReportType print what the remote would show on standard output.
 Imports System.Globalization
-Imports System.Linq
 Imports System.Threading
 
 Namespace WiimoteLib
@@ -84,8 +83,20 @@ Namespace WiimoteLib
                             ws.Battery = Number(value)
                         Case "ir1"
                             ws.IRState.Found1 = value <> "-"
+                            If ws.IRState.Found1 Then
+                                ws.IRState.RawX1 = CInt(parts(0))
+                                ws.IRState.RawY1 = CInt(parts(1))
+                                ws.IRState.X1 = ws.IRState.RawX1 / 1023.0F
+                                ws.IRState.Y1 = ws.IRState.RawY1 / 767.0F
+                            End If
                         Case "ir2"
                             ws.IRState.Found2 = value <> "-"
+                            If ws.IRState.Found2 Then
+                                ws.IRState.RawX2 = CInt(parts(0))
+                                ws.IRState.RawY2 = CInt(parts(1))
+                                ws.IRState.X2 = ws.IRState.RawX2 / 1023.0F
+                                ws.IRState.Y2 = ws.IRState.RawY2 / 767.0F
+                            End If
                     End Select
                     changed = True
                 Next
@@ -134,6 +145,8 @@ Namespace WiimoteLib
 
     Public Structure IRState
         Public Found1, Found2 As Boolean
+        Public RawX1, RawY1, RawX2, RawY2 As Integer
+        Public X1, Y1, X2, Y2 As Single
     End Structure
 
     Public Class WiimoteChangedEventArgs
