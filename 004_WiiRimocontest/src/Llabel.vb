@@ -3,9 +3,9 @@ Imports WiimoteLib
 Public Class Llabel
 
     'Viiモート
-    Dim wm As Wiimote
+    Dim wm As New Wiimote
 
-    Dim gX As Double
+    Dim gX As Double = 0.98
     Dim Ymax As Double
 
     Dim SwingFlip As Boolean
@@ -13,23 +13,23 @@ Public Class Llabel
     Dim LEDState As Integer
     Dim ZAccel As Single
 
-    Private SQ As ArrayList
+    Private SQ As New ArrayList
     Const SAMPLE_MAX As Integer = 10
 
     Dim rotateRad As Double
     Dim rotateDeg As Integer
     Dim dSize As Double
-    Dim dSQ As ArrayList
+    Dim dSQ As New ArrayList
 
-    Dim avPA As ArrayList
-    Dim avRA As ArrayList
+    Dim avPA As New ArrayList
+    Dim avRA As New ArrayList
 
     Dim rP As Integer
     Dim rR As Integer
-    Dim outputFlag() As Boolean
-    Dim bupFlag() As Boolean
+    Dim outputFlag(4) As Boolean
+    Dim bupFlag(4) As Boolean
 
-    Dim b As Bitmap
+    Dim b As New Bitmap(256, 177)
     Dim g As Graphics
 
     Dim DoubleIR_State As Boolean
@@ -38,29 +38,29 @@ Public Class Llabel
     Dim StartIRPos As Point
     Dim StartIRRotate As Double
 
-    Dim imageZoom As Double, imageZoomBup As Double
-    Dim ImagePos As Point, ImagePosBup As Point
+    Dim imageZoom As Double = 1, imageZoomBup As Double
+    Dim ImagePos As New Point(400, 300), ImagePosBup As Point
     Dim ImageRotate As Double, ImageRotateBup As Double
 
     Dim OldFlamePoint As Point
     Dim InertialDeltaPoint As Point
-    Dim DECELERATION As Double
-    Dim MIN_DELTA As Integer
+    Dim DECELERATION As Double = 0.9
+    Dim MIN_DELTA As Integer = 1
 
     Dim OldFlameRotate As Double
     Dim InertialDeltaRotate As Double
-    Dim ROTATE_DECELERATION As Double
-    Dim ROTATE_MIN_DELTA As Double
+    Dim ROTATE_DECELERATION As Double = 0.9
+    Dim ROTATE_MIN_DELTA As Double = 0.001
 
     Dim OldFlameZoom As Double
     Dim InertialDeltaZoom As Double
-    Dim ZOOM_DECELERATION As Double
-    Dim ZOOM_MIN_DELTA As Double
+    Dim ZOOM_DECELERATION As Double = 0.9
+    Dim ZOOM_MIN_DELTA As Double = 0.001
 
     Dim InertialMode As Boolean
     Dim InertialButton As Boolean
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler wm.WiimoteChanged, AddressOf wm_WiimoteChanged
         AddHandler wm.WiimoteExtensionChanged, AddressOf wm_WiimoteExtensionChanged
 
@@ -88,6 +88,146 @@ Public Class Llabel
         ' update UI
         BeginInvoke(New UpdateWiimoteStateDelegate(AddressOf UpdateWiimoteState), args)
     End Sub
+    ' The accelerometer half keeps the rules of 003's Form1; the IR half moves, zooms and turns
+    ' the viewer's image by the IR points.
+    Private Sub UpdateWiimoteState(ByVal args As WiimoteChangedEventArgs)
+        Dim ws As WiimoteState = args.WiimoteState
+
+        If ws.ButtonState.A Then
+            Label1.Text &= "+"
+        End If
+
+        If ws.AccelState.Y >= 2.8 And SwingFlip = False Then
+            Ymax = ws.AccelState.Y
+            Label2.Text = "最高加速度:" & Ymax
+            Label3.Text = CInt(Label3.Text) + 1
+            SwingFlip = True
+            System.Windows.Forms.Application.DoEvents()
+            If LEDState = 4 Then
+                LEDState = 1
+            Else
+                LEDState += 1
+            End If
+            Dim LEDFlag(4) As Boolean
+            LEDFlag(LEDState) = True
+            wm.SetLEDs(LEDFlag(1), LEDFlag(2), LEDFlag(3), LEDFlag(4))
+            wm.SetRumble(True)
+            wm.SetRumble(False)
+        ElseIf ws.AccelState.Y <= 2.8 Or ws.AccelState.Z > 2.5 Then
+            Ymax = 0
+            SwingFlip = False
+        End If
+
+        ' The angle from Y in degrees, a NaN from Asin taken as 0, averaged over the last 10.
+        Dim Y As Double = ws.AccelState.Y
+        If Y = 0 Then Y = 0.00000001
+        Y = -Math.Asin(Y / gX) * (180 / 3.141592)
+        If Not (Y > -200000000) Then Y = 0
+        SQ.Add(CInt(Y))
+        If SQ.Count > SAMPLE_MAX Then SQ.RemoveAt(0)
+        Dim AV As Integer = 0
+        For Each sample As Integer In SQ
+            AV += sample
+        Next
+        AV = AV / 10
+        If AV > 90 Then AV = 90
+        rotateDeg = AV
+        Label6.Text = AV.ToString
+
+        ZAccel = ws.AccelState.Z
+
+        Dim AnglePitch As Double = -Math.Asin(ws.AccelState.Y / gX)
+        Dim AngleRoll As Double = Math.Asin(ws.AccelState.X / (gX * Math.Cos(AnglePitch)))
+        avPA.Add((180 / Math.PI) * AnglePitch)
+        avRA.Add((180 / Math.PI) * AngleRoll)
+        If avPA.Count > SAMPLE_MAX Then avPA.RemoveAt(0)
+        If avRA.Count > SAMPLE_MAX Then avRA.RemoveAt(0)
+        ' A NaN angle throws when it is turned into an Integer, so rP and rR keep their values
+        ' until it leaves the queue.
+        Try
+            rP = AverageAngle(avPA)
+            rR = AverageAngle(avRA)
+        Catch ex As OverflowException
+        End Try
+        Rlabel.Text = rR
+        Plabel.Text = rP
+
+        If ws.Battery > &HC8 Then
+            Label4.Text = &HC8
+        Else
+            Label4.Text = Fix(ws.Battery)
+        End If
+        Label5.Text = (4800.0F * (ws.Battery / 48.0F) / 192.0F).ToString("F")
+
+        Dim ir As IRState = ws.IRState
+        lblIR1.Text = If(ir.Found1, ir.X1.ToString("F3") & ", " & ir.Y1.ToString("F3"), "未検出")
+        lblIR1Raw.Text = If(ir.Found1, ir.RawX1 & ", " & ir.RawY1, "未検出")
+        lblIR2.Text = If(ir.Found2, ir.X2.ToString("F3") & ", " & ir.Y2.ToString("F3"), "未検出")
+        lblIR2Raw.Text = If(ir.Found2, ir.RawX2 & ", " & ir.RawY2, "未検出")
+        If RealTimeCheck.Checked Then
+            g.Clear(Color.Black)
+            If ir.Found1 Then g.FillEllipse(Brushes.Red, ir.X1 * b.Width - 3, ir.Y1 * b.Height - 3, 6, 6)
+            If ir.Found2 Then g.FillEllipse(Brushes.Blue, ir.X2 * b.Width - 3, ir.Y2 * b.Height - 3, 6, 6)
+            pbIR.Image = b
+            pbIR.Invalidate()
+        End If
+
+        ' One point moves the image by as much as it moves from where it was first seen.
+        If ir.Found1 Then
+            Dim IRPos As New Point(ir.RawX1, ir.RawY1)
+            If SingleIR_State Then
+                ImagePos = ImagePosBup + (IRPos - StartIRPos)
+                InertialDeltaPoint = ImagePos - OldFlamePoint
+            Else
+                StartIRPos = IRPos
+                ImagePosBup = ImagePos
+                SingleIR_State = True
+            End If
+            IRPosLabel.Text = ImagePos.ToString
+        Else
+            SingleIR_State = False
+        End If
+
+        ' Two points zoom the image by their distance and turn it by the angle of the line between
+        ' them, both against the values when they were first seen together.
+        If ir.Found1 And ir.Found2 Then
+            Dim dx As Double = ir.RawX2 - ir.RawX1
+            Dim dy As Double = ir.RawY2 - ir.RawY1
+            Dim IRLen As Double = Math.Sqrt(dx * dx + dy * dy)
+            Dim IRRotate As Double = Math.Atan2(dy, dx)
+            If DoubleIR_State Then
+                imageZoom = imageZoomBup * IRLen / StartIRLen
+                ImageRotate = ImageRotateBup + (IRRotate - StartIRRotate)
+                InertialDeltaZoom = imageZoom - OldFlameZoom
+                InertialDeltaRotate = ImageRotate - OldFlameRotate
+            Else
+                StartIRLen = IRLen
+                StartIRRotate = IRRotate
+                imageZoomBup = imageZoom
+                ImageRotateBup = ImageRotate
+                DoubleIR_State = True
+            End If
+            LenLabel.Text = IRLen.ToString
+            ImageZoomLabel.Text = imageZoom.ToString
+        Else
+            DoubleIR_State = False
+        End If
+
+        ' Each press of One switches inertial mode once.
+        If ws.ButtonState.One And Not InertialButton Then
+            InertialMode = Not InertialMode
+        End If
+        InertialButton = ws.ButtonState.One
+    End Sub
+
+    ' The sum over the queue is always divided by 10, as in 003, and held within ±45 degrees.
+    Private Function AverageAngle(ByVal angles As ArrayList) As Integer
+        Dim sum As Double = 0
+        For Each angle As Integer In angles
+            sum += angle
+        Next
+        Return Math.Max(-45, Math.Min(45, CInt(sum / 10)))
+    End Function
     ' extension changed updates
     Private Delegate Sub UpdateWiimoteStateDelegate(ByVal args As WiimoteChangedEventArgs)
     Private Sub wm_WiimoteExtensionChanged(ByVal sender As Object, ByVal args As WiimoteExtensionChangedEventArgs)
