@@ -50,7 +50,7 @@ Public Class ChildProgram
     Implements IDisposable
 
     Public ReadOnly Process As New Process
-    Private ReadOnly lines As New List(Of String)
+    Private ReadOnly printed As New List(Of String)
 
     Public Sub New(ByVal exe As String, Optional ByVal keysFile As String = "")
         exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe)
@@ -70,8 +70,40 @@ Public Class ChildProgram
         Process.BeginErrorReadLine()
     End Sub
 
-    Public Sub Send(ByVal ParamArray lines() As String)
-        For Each line As String In lines
+    ''' <summary>
+    ''' Clicks the shown button with this text through xdotool, waiting up to 20 seconds for it.
+    ''' xdotool's own search cannot match the names that Mono gives in UTF-8 alone, so each
+    ''' window's name is read in turn.
+    ''' </summary>
+    Public Shared Sub Press(ByVal text As String)
+        ' The windows of forms that this process has closed go away only once it talks to X again.
+        Application.DoEvents()
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        While watch.ElapsedMilliseconds < 20000
+            For Each window As String In Xdotool("search --onlyvisible --name .").Split(CChar(vbLf))
+                If window <> "" AndAlso Xdotool("getwindowname " & window).TrimEnd() = text Then
+                    Xdotool("mousemove --window " & window & " 5 5 click 1")
+                    Return
+                End If
+            Next
+            Thread.Sleep(200)
+        End While
+        Assert.Fail("no button " & text)
+    End Sub
+
+    Private Shared Function Xdotool(ByVal arguments As String) As String
+        Dim info As New ProcessStartInfo("xdotool", arguments)
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Using run As Process = Process.Start(info)
+            Dim output As String = run.StandardOutput.ReadToEnd()
+            run.WaitForExit()
+            Return output
+        End Using
+    End Function
+
+    Public Sub Send(ByVal ParamArray reports() As String)
+        For Each line As String In reports
             Process.StandardInput.WriteLine(line)
         Next
         Process.StandardInput.Flush()
@@ -79,8 +111,8 @@ Public Class ChildProgram
 
     Private Sub Received(ByVal sender As Object, ByVal e As DataReceivedEventArgs)
         If e.Data Is Nothing Then Return
-        SyncLock lines
-            lines.Add(e.Data)
+        SyncLock printed
+            printed.Add(e.Data)
         End SyncLock
     End Sub
 
@@ -91,17 +123,24 @@ Public Class ChildProgram
     Public Function WaitFor(ByVal text As String, Optional ByVal after As Integer = 0) As Integer
         Dim watch As Stopwatch = Stopwatch.StartNew()
         While watch.ElapsedMilliseconds < 20000
-            SyncLock lines
-                For i As Integer = after To lines.Count - 1
-                    If lines(i).StartsWith(text) Then Return i
+            SyncLock printed
+                For i As Integer = after To printed.Count - 1
+                    If printed(i).StartsWith(text) Then Return i
                 Next
             End SyncLock
             Thread.Sleep(50)
         End While
-        SyncLock lines
-            Assert.Fail("no line " & text & " in:" & vbLf & String.Join(vbLf, lines))
-        End SyncLock
+        Assert.Fail("no line " & text & " in:" & vbLf & String.Join(vbLf, Lines(0)))
         Return -1
+    End Function
+
+    ''' <summary>
+    ''' The lines printed so far after the first "after" ones.
+    ''' </summary>
+    Public Function Lines(ByVal after As Integer) As List(Of String)
+        SyncLock printed
+            Return printed.Skip(after).ToList()
+        End SyncLock
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,4 +1,15 @@
 Public Class Form1Tests
+    Inherits RemoteFormTests
+
+    Protected Overrides Function NewForm() As Form
+        Return New Form1
+    End Function
+
+    Protected Overrides ReadOnly Property Leds As String()
+        Get
+            Return {"LEDs 0110", "LEDs 0100", "LEDs 0010", "LEDs 0001", "LEDs 1000"}
+        End Get
+    End Property
 
     <Fact>
     Public Sub StartConnectsAndLightsLeds2And3()
@@ -8,118 +19,11 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ReportsShowButtonSwingAnglesAndBattery()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            remote.Send(form, "accel=0,-0.49,0.98 buttons=A battery=96")
-            Assert.Equal("A+", form.Controls("Label1").Text)
-            Assert.Equal("3", form.Controls("Label6").Text)
-            Assert.Equal("3", form.Controls("Plabel").Text)
-            Assert.Equal("0", form.Controls("Rlabel").Text)
-            Assert.Equal("96", form.Controls("Label4").Text)
-            Assert.Equal("50.00", form.Controls("Label5").Text)
-
-            remote.Send(form, "accel=0,3,0.98 buttons=")
-            Assert.Equal("A+", form.Controls("Label1").Text)
-            Assert.Equal("1", form.Controls("Label3").Text)
-            Assert.Equal("最高加速度:3", form.Controls("Label2").Text)
-            Assert.EndsWith("LEDs 0110" & vbLf & "LEDs 0100" & vbLf & "Rumble 1" & vbLf & "Rumble 0" & vbLf, remote.Printed.ToString())
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AnglesAverageOverTenAndPitchAndRollStopAt45()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            remote.Send(form, Enumerable.Repeat("accel=0.4,-0.8487,0.49", 3).ToArray())
-            Assert.Equal("18", form.Controls("Label6").Text)
-            Assert.Equal("18", form.Controls("Plabel").Text)
-            remote.Send(form, Enumerable.Repeat("accel=0.4,-0.8487,0.49", 7).ToArray())
-            Assert.Equal("60", form.Controls("Label6").Text)
-            Assert.Equal("45", form.Controls("Plabel").Text)
-            Assert.Equal("45", form.Controls("Rlabel").Text)
-            remote.Send(form, Enumerable.Repeat("accel=-0.4,0.8487,0.49", 10).ToArray())
-            Assert.Equal("-60", form.Controls("Label6").Text)
-            Assert.Equal("-45", form.Controls("Plabel").Text)
-            Assert.Equal("-45", form.Controls("Rlabel").Text)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ImpossibleReadingCountsAsZeroAngleAndKeepsPitchAndRoll()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            remote.Send(form, Enumerable.Repeat("accel=0,-0.49,0.98", 10).ToArray())
-            Assert.Equal("30", form.Controls("Plabel").Text)
-            remote.Send(form, "accel=0,1.5,0.98")
-            Assert.Equal("27", form.Controls("Label6").Text)
-            Assert.Equal("30", form.Controls("Plabel").Text)
-            remote.Send(form, "accel=0,0,0.98")
-            Assert.Equal("24", form.Controls("Label6").Text)
-            Assert.Equal("30", form.Controls("Plabel").Text)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ExtensionSwitchesTheReportType()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            remote.Send(form, "ext=1", "ext=0")
-            Assert.EndsWith("ReportType IRExtensionAccel" & vbLf & "ReportType IRAccel" & vbLf, remote.Printed.ToString())
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Button1MakesTheCurrentZLevel()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            remote.Send(form, "accel=0,-0.49,0.49", "accel=0,-0.49,0.49")
-            Assert.Equal("6", form.Controls("Label6").Text)
-            CType(form.Controls("Button1"), Button).PerformClick()
-            remote.Send(form, "accel=0,-0.49,0.49")
-            Assert.Equal("15", form.Controls("Label6").Text)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub CheckBox1SwitchesRumble()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            Dim rumble As CheckBox = CType(form.Controls("CheckBox1"), CheckBox)
-            rumble.Checked = True
-            Assert.EndsWith("Rumble 1" & vbLf, remote.Printed.ToString())
-            rumble.Checked = False
-            Assert.EndsWith("Rumble 0" & vbLf, remote.Printed.ToString())
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub Button3LightsTheNextLedOnTheSwingCycle()
-        Dim remote As New RemoteFeed
-        Using form As New Form1
-            form.Show()
-            Dim button3 As Button = CType(form.Controls("Button3"), Button)
-            button3.PerformClick()
-            remote.Send(form, "accel=0,3,0.98")
-            button3.PerformClick()
-            button3.PerformClick()
-            Dim leds = From line In remote.Printed.ToString().Split(CChar(vbLf)) Where line.StartsWith("LEDs")
-            Assert.Equal({"LEDs 0110", "LEDs 0100", "LEDs 0010", "LEDs 0001", "LEDs 1000"}, leds)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub Button2RunsTheViewerUntilQ()
         Dim keys As String = IO.Path.GetTempFileName()
         Using program As New ChildProgram("WiiRimocontest.exe", keys)
             program.WaitFor("LEDs 0110")
-            Process.Start("xdotool", "search --sync --onlyvisible --name ^Button2$ mousemove --window %1 5 5 click 1").WaitForExit()
+            ChildProgram.Press("Button2")
             program.WaitFor("LoadGraph side.png", program.WaitFor("LoadGraph front.png", program.WaitFor("LoadGraph body2.png", program.WaitFor("LoadGraph bg2.png"))))
 
             program.Send(Enumerable.Repeat("accel=0,-0.49,0.98 buttons=B", 10).ToArray())
