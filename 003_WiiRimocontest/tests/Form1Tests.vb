@@ -12,13 +12,6 @@ Public Class Form1Tests
     End Property
 
     <Fact>
-    Public Sub StartConnectsAndLightsLeds2And3()
-        Using program As New ChildProgram("WiiRimocontest.exe")
-            program.WaitFor("LEDs 0110", program.WaitFor("ReportType IRAccel"))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub Button2RunsTheViewerUntilQ()
         Dim keys As String = IO.Path.GetTempFileName()
         Using program As New ChildProgram("WiiRimocontest.exe", keys)

@@ -11,6 +11,13 @@ Public MustInherit Class RemoteFormTests
     Protected MustOverride ReadOnly Property Leds As String()
 
     <Fact>
+    Public Sub StartConnectsAndSetsTheLeds()
+        Using program As New ChildProgram("WiiRimocontest.exe")
+            program.WaitFor(Leds(0), program.WaitFor("ReportType IRAccel"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReportsShowButtonSwingAnglesAndBattery()
         Dim remote As New RemoteFeed
         Using form As Form = NewForm()

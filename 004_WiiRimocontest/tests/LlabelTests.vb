@@ -12,13 +12,6 @@ Public Class LlabelTests
     End Property
 
     <Fact>
-    Public Sub StartConnectsAndTurnsTheLedsOff()
-        Using program As New ChildProgram("WiiRimocontest.exe")
-            program.WaitFor("LEDs 0000", program.WaitFor("ReportType IRAccel"))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub IRPointsMoveAndZoomTheImageAndShowInTheLabels()
         Dim remote As New RemoteFeed
         Using form As New Llabel

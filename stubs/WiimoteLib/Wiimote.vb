@@ -61,12 +61,12 @@ Namespace WiimoteLib
                 For Each field As String In line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                     Dim pair() As String = field.Split(New Char() {"="c}, 2)
                     Dim value As String = If(pair.Length > 1, pair(1), "")
-                    Dim parts() As String = value.Split(","c)
                     Select Case pair(0)
                         Case "ext"
                             extension = New WiimoteExtensionChangedEventArgs(value = "1")
                             Continue For
                         Case "accel"
+                            Dim parts() As String = value.Split(","c)
                             ws.AccelState.X = Number(parts(0))
                             ws.AccelState.Y = Number(parts(1))
                             ws.AccelState.Z = Number(parts(2))
@@ -82,21 +82,9 @@ Namespace WiimoteLib
                         Case "battery"
                             ws.Battery = Number(value)
                         Case "ir1"
-                            ws.IRState.Found1 = value <> "-"
-                            If ws.IRState.Found1 Then
-                                ws.IRState.RawX1 = CInt(parts(0))
-                                ws.IRState.RawY1 = CInt(parts(1))
-                                ws.IRState.X1 = ws.IRState.RawX1 / 1023.0F
-                                ws.IRState.Y1 = ws.IRState.RawY1 / 767.0F
-                            End If
+                            ReadPoint(value, ws.IRState.Found1, ws.IRState.RawX1, ws.IRState.RawY1, ws.IRState.X1, ws.IRState.Y1)
                         Case "ir2"
-                            ws.IRState.Found2 = value <> "-"
-                            If ws.IRState.Found2 Then
-                                ws.IRState.RawX2 = CInt(parts(0))
-                                ws.IRState.RawY2 = CInt(parts(1))
-                                ws.IRState.X2 = ws.IRState.RawX2 / 1023.0F
-                                ws.IRState.Y2 = ws.IRState.RawY2 / 767.0F
-                            End If
+                            ReadPoint(value, ws.IRState.Found2, ws.IRState.RawX2, ws.IRState.RawY2, ws.IRState.X2, ws.IRState.Y2)
                     End Select
                     changed = True
                 Next
@@ -111,6 +99,18 @@ Namespace WiimoteLib
                 End If
                 line = Console.In.ReadLine()
             End While
+        End Sub
+
+        ' An IR point: "-" when not found, else its raw camera position, also scaled to 0-1.
+        Private Shared Sub ReadPoint(ByVal value As String, ByRef found As Boolean, ByRef rawX As Integer, ByRef rawY As Integer, ByRef x As Single, ByRef y As Single)
+            found = value <> "-"
+            If found Then
+                Dim parts() As String = value.Split(","c)
+                rawX = CInt(parts(0))
+                rawY = CInt(parts(1))
+                x = rawX / 1023.0F
+                y = rawY / 767.0F
+            End If
         End Sub
 
         Private Shared Function Bit(ByVal lit As Boolean) As String
