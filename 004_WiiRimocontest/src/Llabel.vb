@@ -88,6 +88,7 @@ Public Class Llabel
         ' update UI
         BeginInvoke(New UpdateWiimoteStateDelegate(AddressOf UpdateWiimoteState), args)
     End Sub
+
     ' The accelerometer half keeps the rules of 003's Form1; the IR half moves, zooms and turns
     ' the viewer's image by the IR points.
     Private Sub UpdateWiimoteState(ByVal args As WiimoteChangedEventArgs)
@@ -228,6 +229,7 @@ Public Class Llabel
         Next
         Return Math.Max(-45, Math.Min(45, CInt(sum / 10)))
     End Function
+
     ' extension changed updates
     Private Delegate Sub UpdateWiimoteStateDelegate(ByVal args As WiimoteChangedEventArgs)
     Private Sub wm_WiimoteExtensionChanged(ByVal sender As Object, ByVal args As WiimoteExtensionChangedEventArgs)
