@@ -3,7 +3,7 @@ Public Class TrackerTests
     <Fact>
     Public Sub StartOpensTheTrackerWindow()
         Using program As New ChildProgram("DokodemoPenTablet.exe")
-            Assert.False(program.Process.WaitForExit(3000), "the program ended")
+            Assert.False(program.Process.WaitForExit(3000), String.Join(vbLf, program.Lines(0)))
         End Using
         ' Mono widens the 60x60 client area while the designer sets it (to its minimum window width,
         ' then to its own font), so only the placeholder image keeps that size here.
