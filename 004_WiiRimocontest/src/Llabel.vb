@@ -170,7 +170,6 @@ Public Class Llabel
             If ir.Found1 Then g.FillEllipse(Brushes.Red, ir.X1 * b.Width - 3, ir.Y1 * b.Height - 3, 6, 6)
             If ir.Found2 Then g.FillEllipse(Brushes.Blue, ir.X2 * b.Width - 3, ir.Y2 * b.Height - 3, 6, 6)
             pbIR.Image = b
-            pbIR.Invalidate()
         End If
 
         ' One point moves the image by as much as it moves from where it was first seen.
