@@ -27,13 +27,7 @@ Public Class Form1Tests
             program.Send("buttons=A")
             program.WaitFor("DrawString 20 50 巫女♪ 16728128", frame)
 
-            IO.File.WriteAllText(keys, "25")
-            frame = program.WaitFor("PlayMusic test.mp3 1", frame)
-            IO.File.WriteAllText(keys, "31")
-            program.WaitFor("StopMusic", frame)
-            IO.File.WriteAllText(keys, "16")
-            Assert.True(program.Process.WaitForExit(10000), "Q does not end the program")
-            Assert.Equal(0, program.Process.ExitCode)
+            PlayStopAndQuit(program, keys, frame)
         End Using
         IO.File.Delete(keys)
     End Sub

@@ -10,6 +10,20 @@ Public MustInherit Class RemoteFormTests
     ''' </summary>
     Protected MustOverride ReadOnly Property Leds As String()
 
+    ''' <summary>
+    ''' Lists P, then S, then Q in the viewer's keys file: the music plays and stops, and the
+    ''' program ends.
+    ''' </summary>
+    Protected Shared Sub PlayStopAndQuit(ByVal program As ChildProgram, ByVal keys As String, ByVal frame As Integer)
+            IO.File.WriteAllText(keys, "25")
+            frame = program.WaitFor("PlayMusic test.mp3 1", frame)
+            IO.File.WriteAllText(keys, "31")
+            program.WaitFor("StopMusic", frame)
+            IO.File.WriteAllText(keys, "16")
+            Assert.True(program.Process.WaitForExit(10000), "Q does not end the program")
+            Assert.Equal(0, program.Process.ExitCode)
+    End Sub
+
     <Fact>
     Public Sub StartConnectsAndSetsTheLeds()
         Using program As New ChildProgram("WiiRimocontest.exe")

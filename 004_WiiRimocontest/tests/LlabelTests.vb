@@ -86,13 +86,7 @@ Public Class LlabelTests
             Threading.Thread.Sleep(200)
             Assert.DoesNotContain("DrawGraph 0 20 3 -1", program.Lines(frame))
 
-            IO.File.WriteAllText(keys, "25")
-            frame = program.WaitFor("PlayMusic test.mp3 1", frame)
-            IO.File.WriteAllText(keys, "31")
-            program.WaitFor("StopMusic", frame)
-            IO.File.WriteAllText(keys, "16")
-            Assert.True(program.Process.WaitForExit(10000), "Q does not end the program")
-            Assert.Equal(0, program.Process.ExitCode)
+            PlayStopAndQuit(program, keys, frame)
         End Using
         IO.File.Delete(keys)
     End Sub
