@@ -45,7 +45,7 @@ Public Class Llabel
     Dim OldFlamePoint As Point
     Dim InertialDeltaPoint As Point
     Dim DECELERATION As Double = 0.9
-    Dim MIN_DELTA As Integer = 1
+    Dim MIN_DELTA As Integer = 4
 
     Dim OldFlameRotate As Double
     Dim InertialDeltaRotate As Double

@@ -71,7 +71,7 @@ Public Class LlabelTests
             program.Send("buttons= ir1=500,400 ir2=600,400", "ir1=500,400 ir2=500,600")
             frame = program.WaitFor("DrawRotaGraph 400 300 2 1.571 1 0 0", frame)
 
-            ' Inertial mode on; once tracking is lost the image coasts on and slows down.
+            ' Inertial mode on; once tracking is lost the image coasts on, slows down and comes to rest.
             program.Send("ir1=- ir2=-", "buttons=One", "buttons=")
             frame = program.WaitFor("DrawGraph 0 20 3 -1", frame)
             program.Send("ir1=500,400", "ir1=540,400", "ir1=-")
@@ -79,6 +79,8 @@ Public Class LlabelTests
             Dim xs As List(Of Integer) = (From line In program.Lines(frame) Where line.StartsWith("DrawRotaGraph")
                                           Select CInt(line.Split(" "c)(1))).SkipWhile(Function(x) x = 400).ToList()
             Assert.True(xs(1) - xs(0) > xs(7) - xs(6) AndAlso xs(7) > xs(6), String.Join(" ", xs))
+            Dim rest As Integer = xs.Last()
+            Assert.True(xs.Skip(xs.Count - 5).All(Function(x) x = rest) AndAlso rest > 400 AndAlso rest < 800, String.Join(" ", xs))
 
             program.Send("buttons=One", "buttons=")
             Threading.Thread.Sleep(500)
