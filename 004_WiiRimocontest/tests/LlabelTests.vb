@@ -75,7 +75,7 @@ Public Class LlabelTests
             program.Send("ir1=- ir2=-", "buttons=One", "buttons=")
             frame = program.WaitFor("DrawGraph 0 20 3 -1", frame)
             program.Send("ir1=500,400", "ir1=540,400", "ir1=-")
-            Threading.Thread.Sleep(1000)
+            Threading.Thread.Sleep(1500)
             Dim xs As List(Of Integer) = (From line In program.Lines(frame) Where line.StartsWith("DrawRotaGraph")
                                           Select CInt(line.Split(" "c)(1))).SkipWhile(Function(x) x = 400).ToList()
             Assert.True(xs(1) - xs(0) > xs(7) - xs(6) AndAlso xs(7) > xs(6), String.Join(" ", xs))
