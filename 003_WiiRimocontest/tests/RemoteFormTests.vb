@@ -15,13 +15,13 @@ Public MustInherit Class RemoteFormTests
     ''' program ends.
     ''' </summary>
     Protected Shared Sub PlayStopAndQuit(ByVal program As ChildProgram, ByVal keys As String, ByVal frame As Integer)
-            IO.File.WriteAllText(keys, "25")
-            frame = program.WaitFor("PlayMusic test.mp3 1", frame)
-            IO.File.WriteAllText(keys, "31")
-            program.WaitFor("StopMusic", frame)
-            IO.File.WriteAllText(keys, "16")
-            Assert.True(program.Process.WaitForExit(10000), "Q does not end the program")
-            Assert.Equal(0, program.Process.ExitCode)
+        IO.File.WriteAllText(keys, "25")
+        frame = program.WaitFor("PlayMusic test.mp3 1", frame)
+        IO.File.WriteAllText(keys, "31")
+        program.WaitFor("StopMusic", frame)
+        IO.File.WriteAllText(keys, "16")
+        Assert.True(program.Process.WaitForExit(10000), "Q does not end the program")
+        Assert.Equal(0, program.Process.ExitCode)
     End Sub
 
     <Fact>
