@@ -19,15 +19,15 @@ Public Class Llabel
     Dim rotateRad As Double
     Dim rotateDeg As Integer
     Dim dSize As Double
-    Dim dSQ As New ArrayList
+    Dim dSQ As ArrayList
 
     Dim avPA As New ArrayList
     Dim avRA As New ArrayList
 
     Dim rP As Integer
     Dim rR As Integer
-    Dim outputFlag(4) As Boolean
-    Dim bupFlag(4) As Boolean
+    Dim outputFlag() As Boolean
+    Dim bupFlag() As Boolean
 
     Dim b As New Bitmap(256, 177)
     Dim g As Graphics
