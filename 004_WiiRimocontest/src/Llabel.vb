@@ -126,11 +126,7 @@ Public Class Llabel
         If Not (Y > -200000000) Then Y = 0
         SQ.Add(CInt(Y))
         If SQ.Count > SAMPLE_MAX Then SQ.RemoveAt(0)
-        Dim AV As Integer = 0
-        For Each sample As Integer In SQ
-            AV += sample
-        Next
-        AV = AV / 10
+        Dim AV As Integer = AverageAngle(SQ)
         If AV > 90 Then AV = 90
         rotateDeg = AV
         Label6.Text = AV.ToString
@@ -146,8 +142,8 @@ Public Class Llabel
         ' A NaN angle throws when it is turned into an Integer, so rP and rR keep their values
         ' until it leaves the queue.
         Try
-            rP = AverageAngle(avPA)
-            rR = AverageAngle(avRA)
+            rP = Math.Max(-45, Math.Min(45, AverageAngle(avPA)))
+            rR = Math.Max(-45, Math.Min(45, AverageAngle(avRA)))
         Catch ex As OverflowException
         End Try
         Rlabel.Text = rR
@@ -220,13 +216,13 @@ Public Class Llabel
         InertialButton = ws.ButtonState.One
     End Sub
 
-    ' The sum over the queue is always divided by 10, as in 003, and held within ±45 degrees.
+    ' The sum over the queue is always divided by 10, as in 003.
     Private Function AverageAngle(ByVal angles As ArrayList) As Integer
         Dim sum As Double = 0
         For Each angle As Integer In angles
             sum += angle
         Next
-        Return Math.Max(-45, Math.Min(45, CInt(sum / 10)))
+        Return CInt(sum / 10)
     End Function
 
     ' extension changed updates
