@@ -26,6 +26,13 @@ Public Class Form1
         wm.SetLEDs(False, True, True, False)
     End Sub
 
+    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' 閉じたフォームにレポートを渡さない
+        RemoveHandler wm.WiimoteChanged, AddressOf wm_WiimoteChanged
+        RemoveHandler wm.WiimoteExtensionChanged, AddressOf wm_WiimoteExtensionChanged
+        wm.Disconnect()
+    End Sub
+
 
     'Wiiの拡張機器変更
     Private Sub UpdateExtensionChanged(ByVal args As WiimoteExtensionChangedEventArgs)

@@ -1,6 +1,7 @@
 ' Stand-in for the WiimoteLib library and the Wii Remote, which these machines cannot have.
-' After Connect, a background thread reads report lines from standard input, each holding
-' space-separated optional fields (accel=X,Y,Z buttons=A+B battery=N ir1=X,Y ir2=X,Y ext=1).
+' After Connect, and until Disconnect, a background thread reads report lines from standard
+' input, each holding space-separated optional fields (accel=X,Y,Z buttons=A+B battery=N ir1=X,Y
+' ir2=X,Y ext=1).
 ' SetLEDs, SetRumble and SetReportType print what the remote would show on standard output.
 Imports System.Globalization
 Imports System.Threading
@@ -17,6 +18,7 @@ Namespace WiimoteLib
         Public Event WiimoteExtensionChanged As EventHandler(Of WiimoteExtensionChangedEventArgs)
 
         Private mState As New WiimoteState
+        Private mConnected As Boolean
 
         Public ReadOnly Property WiimoteState As WiimoteState
             Get
@@ -25,9 +27,15 @@ Namespace WiimoteLib
         End Property
 
         Public Sub Connect()
+            mConnected = True
             Dim reader As New Thread(AddressOf ReadReports)
             reader.IsBackground = True
             reader.Start()
+        End Sub
+
+        ' The line read after this ends the reading; no more reports are raised.
+        Public Sub Disconnect()
+            mConnected = False
         End Sub
 
         Public Sub SetReportType(ByVal type As InputReport, ByVal continuous As Boolean)
@@ -51,7 +59,7 @@ Namespace WiimoteLib
         ' Each line becomes a new WiimoteState, so a handler queued for one report sees that report.
         Private Sub ReadReports()
             Dim line As String = Console.In.ReadLine()
-            While line IsNot Nothing
+            While line IsNot Nothing AndAlso mConnected
                 Dim ws As WiimoteState
                 Dim changed As Boolean = False
                 Dim extension As WiimoteExtensionChangedEventArgs = Nothing
