@@ -50,6 +50,13 @@ Partial Public Class Form1
         wm.SetLEDs(False, True, True, False)
     End Sub
 
+    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        '閉じたフォームにレポートを渡さない
+        RemoveHandler wm.WiimoteChanged, AddressOf wm_WiimoteChanged
+        RemoveHandler wm.WiimoteExtensionChanged, AddressOf wm_WiimoteExtensionChanged
+        wm.Disconnect()
+    End Sub
+
 
     ''' <summary>
     ''' エクステンションが取り付けられたら、レポートタイプを変更する
@@ -308,6 +315,7 @@ Partial Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         '初期化
+        Button2.Enabled = False
         Dx_Init()
         Dx_ChangeWindowMode(0)
         Dx_SetDrawScreen(-2)
@@ -324,9 +332,9 @@ Partial Public Class Form1
         Dx_ChangeFontType(3)
         Dx_SetFontSize(25)
 
-        While (True)
-            ' The loop never returns on its own. This call lets queued BeginInvoke updates run and
-            ' change rP, rR and rotateDeg while drawing.
+        While Not IsDisposed
+            ' The loop runs until the form is closed. This call lets queued BeginInvoke updates run
+            ' and change rP, rR and rotateDeg while drawing.
             Application.DoEvents()
 
             '描画初期化
@@ -366,6 +374,9 @@ Partial Public Class Form1
                 Dx_StopMusic()
             End If
         End While
+        ' The form is closed. DoEvents may have taken the message that ends the program, so it
+        ' ends here, as on Q.
+        End
 
     End Sub
 

@@ -24,6 +24,22 @@ Public MustInherit Class RemoteFormTests
         Assert.Equal(0, program.Process.ExitCode)
     End Sub
 
+    ''' <summary>
+    ''' Starts the viewer with this button, clicks it once more, and closes the form with this title
+    ''' while the remote reports: the viewer starts only once, and the program ends.
+    ''' </summary>
+    Protected Shared Sub ClickAgainAndClose(ByVal button As String, ByVal title As String)
+        Using program As New ChildProgram("WiiRimocontest.exe")
+            program.WaitFor("LEDs")
+            ChildProgram.Press(button)
+            program.WaitFor("ScreenFlip")
+            ChildProgram.Press(button)
+            program.WaitFor("ScreenFlip", program.WaitFor("ScreenFlip", program.Lines(0).Count) + 1)
+            program.CloseWhileReporting(title)
+            Assert.Single(program.Lines(0).Where(Function(line) line = "Init"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub StartConnectsAndSetsTheLeds()
         Using program As New ChildProgram("WiiRimocontest.exe")

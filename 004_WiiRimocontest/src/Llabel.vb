@@ -72,6 +72,13 @@ Public Class Llabel
 
         wm.SetLEDs(False, False, False, False)
     End Sub
+
+    Private Sub Form1_FormClosed(ByVal sender As System.Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        ' no more updates for the closed form
+        RemoveHandler wm.WiimoteChanged, AddressOf wm_WiimoteChanged
+        RemoveHandler wm.WiimoteExtensionChanged, AddressOf wm_WiimoteExtensionChanged
+        wm.Disconnect()
+    End Sub
     ' update app for extension change
     Private Delegate Sub UpdateExtensionChangedDelegate(ByVal args As WiimoteExtensionChangedEventArgs)
     Private Sub UpdateExtensionChanged(ByVal args As WiimoteExtensionChangedEventArgs)
@@ -241,6 +248,7 @@ Public Class Llabel
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
+        Button2.Enabled = False
         DxLib_VB.Dx_Init()
 
         DxLib_VB.Dx_SetGraphMode(800, 600, 32)
@@ -267,9 +275,9 @@ Public Class Llabel
         DxLib_VB.Dx_ChangeFontType(3)
         DxLib_VB.Dx_SetFontSize(25)
 
-        ' This loop never returns on its own and runs on the form's thread. DoEvents keeps the
-        ' form and the queued remote updates running between frames.
-        Do While True
+        ' This loop runs on the form's thread until the form is closed. DoEvents keeps the form and
+        ' the queued remote updates running between frames.
+        Do While Not IsDisposed
 
             System.Windows.Forms.Application.DoEvents()
 
@@ -387,6 +395,9 @@ Public Class Llabel
             OldFlameZoom = imageZoom
 
         Loop
+        ' The form is closed. DoEvents may have taken the message that ends the program, so it
+        ' ends here, as on Q.
+        End
 
 
     End Sub

@@ -91,5 +91,6 @@ Public Class LlabelTests
             PlayStopAndQuit(program, keys, frame)
         End Using
         IO.File.Delete(keys)
+        ClickAgainAndClose("起動", "IRモーショントラッカー")
     End Sub
 End Class
