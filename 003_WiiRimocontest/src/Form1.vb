@@ -106,7 +106,8 @@ Partial Public Class Form1
 
             '振動
             wm.SetRumble(True)
-            wm.SetRumble(False)
+            System.Threading.Thread.Sleep(25)
+            wm.SetRumble(CheckBox1.Checked)
         ElseIf ws.AccelState.Y <= 2.8 Or ws.AccelState.Z > 2.5 Then
             ' Reached when Y is at or below 2.8, or when Z is above 2.5. Either one re-arms
             ' SwingFlip, so a swing is counted only once.

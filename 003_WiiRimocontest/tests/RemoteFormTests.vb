@@ -134,6 +134,9 @@ Public MustInherit Class RemoteFormTests
             Dim rumble As CheckBox = CType(form.Controls("CheckBox1"), CheckBox)
             rumble.Checked = True
             Assert.EndsWith("Rumble 1" & vbLf, remote.Printed.ToString())
+            ' A swing's pulse leaves the rumble on while checked.
+            remote.Send(form, "accel=0,3,0.98")
+            Assert.EndsWith("Rumble 1" & vbLf & "Rumble 1" & vbLf, remote.Printed.ToString())
             rumble.Checked = False
             Assert.EndsWith("Rumble 0" & vbLf, remote.Printed.ToString())
         End Using

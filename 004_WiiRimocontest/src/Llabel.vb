@@ -120,7 +120,8 @@ Public Class Llabel
             LEDFlag(LEDState) = True
             wm.SetLEDs(LEDFlag(1), LEDFlag(2), LEDFlag(3), LEDFlag(4))
             wm.SetRumble(True)
-            wm.SetRumble(False)
+            System.Threading.Thread.Sleep(25)
+            wm.SetRumble(CheckBox1.Checked)
         ElseIf ws.AccelState.Y <= 2.8 Or ws.AccelState.Z > 2.5 Then
             Ymax = 0
             SwingFlip = False
