@@ -125,8 +125,7 @@ Public Class Form1
         For Each i As Integer In SQ
             Zsqt += i
         Next
-        ' The sum is always divided by 2, so 40 and 50 give 45.
-        Zsqt = Zsqt / 2                                                         '配列の合計を要素数で割る
+        Zsqt = Zsqt / SQ.Count                                                  '配列の合計を要素数で割る
         Label6.Text = Zsqt.ToString                                             'ラベルに平均値を代入
 
         '所在をグローバルに保管

@@ -15,7 +15,7 @@ Public Class Form1Tests
             form.Show()
             remote.Send(form, "accel=0,0,0.49 buttons=A battery=96")
             Assert.Equal("A+", form.Controls("Label1").Text)
-            Assert.Equal("30", form.Controls("Label6").Text)
+            Assert.Equal("60", form.Controls("Label6").Text)
             Assert.Equal("96", form.Controls("Label4").Text)
             Assert.Equal("50.00", form.Controls("Label5").Text)
 

@@ -141,9 +141,8 @@ Partial Public Class Form1
         For Each sample As Integer In SQ
             AV = AV + sample
         Next
-        ' Always divides by 10, not SQ.Count, so the average reads low until the queue is full:
-        ' three samples of 30 give 9. The result is rounded into the Integer.
-        AV = AV / 10
+        ' The result is rounded into the Integer.
+        AV = AV / SQ.Count
 
         ' Only the upper bound is clamped; negative averages pass through to rotateDeg.
         If AV > 90 Then
@@ -169,8 +168,7 @@ Partial Public Class Form1
         For Each dSample As Double In dSQ
             AVV = AVV + dSample
         Next
-        ' Same fixed divisor: four samples of 0.5 give 0.2.
-        AVV = AVV / 10
+        AVV = AVV / dSQ.Count
         dSize = AVV
 
 
@@ -221,7 +219,7 @@ Partial Public Class Form1
             For Each tmpii In avPA
                 tmpiia = tmpiia + tmpii
             Next
-            tmpiia = CInt(tmpiia / 10)
+            tmpiia = CInt(tmpiia / avPA.Count)
 
             If tmpiia > yDirAngle Then
                 tmpiia = yDirAngle
@@ -245,7 +243,7 @@ Partial Public Class Form1
             For Each tmpii In avRA
                 tmpiia = tmpiia + tmpii
             Next
-            tmpiia = CInt(tmpiia / 10)
+            tmpiia = CInt(tmpiia / avRA.Count)
 
             If tmpiia > yDirAngle Then
                 tmpiia = yDirAngle

@@ -224,13 +224,13 @@ Public Class Llabel
         InertialButton = ws.ButtonState.One
     End Sub
 
-    ' The sum over the queue is always divided by 10, as in 003.
+    ' The average over the samples in the queue, as in 003.
     Private Function AverageAngle(ByVal angles As ArrayList) As Integer
         Dim sum As Double = 0
         For Each angle As Integer In angles
             sum += angle
         Next
-        Return CInt(sum / 10)
+        Return CInt(sum / angles.Count)
     End Function
 
     ' extension changed updates
