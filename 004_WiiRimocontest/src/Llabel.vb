@@ -320,9 +320,7 @@ Public Class Llabel
 
                 If Not wm.WiimoteState.IRState.Found2 Then
                     imageZoom += InertialDeltaZoom
-                    ' Only a positive zoom delta above ZOOM_MIN_DELTA keeps decaying. Any negative
-                    ' delta is applied once and then cleared.
-                    If InertialDeltaZoom > ZOOM_MIN_DELTA Then
+                    If Math.Abs(InertialDeltaZoom) > ZOOM_MIN_DELTA Then
                         InertialDeltaZoom = InertialDeltaZoom * ZOOM_DECELERATION
                     Else
                         InertialDeltaZoom = 0.0
