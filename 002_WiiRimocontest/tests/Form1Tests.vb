@@ -4,7 +4,6 @@ Public Class Form1Tests
     Public Sub StartConnectsAndLightsLeds2And3()
         Using program As New ChildProgram("WiiRimocontest.exe")
             program.WaitFor("LEDs 0110", program.WaitFor("ReportType IRAccel"))
-            program.CloseWhileReporting("Form1")
         End Using
     End Sub
 

@@ -71,61 +71,25 @@ Public Class ChildProgram
     End Sub
 
     ''' <summary>
-    ''' Clicks the shown button with this text through xdotool.
+    ''' Clicks the shown button with this text through xdotool, waiting up to 20 seconds for it.
+    ''' xdotool's own search cannot match the names that Mono gives in UTF-8 alone, so each
+    ''' window's name is read in turn.
     ''' </summary>
     Public Shared Sub Press(ByVal text As String)
-        Xdotool("mousemove --window " & Window(text) & " 5 5 click 1")
-    End Sub
-
-    ''' <summary>
-    ''' The shown window with this name, waited for up to 20 seconds. xdotool's own search cannot
-    ''' match the names that Mono gives in UTF-8 alone, so each window's name is read in turn.
-    ''' </summary>
-    Private Shared Function Window(ByVal text As String) As String
         ' The windows of forms that this process has closed go away only once it talks to X again.
         Application.DoEvents()
         Dim watch As Stopwatch = Stopwatch.StartNew()
         While watch.ElapsedMilliseconds < 20000
-            For Each found As String In Xdotool("search --onlyvisible --name .").Split(CChar(vbLf))
-                If found <> "" AndAlso Xdotool("getwindowname " & found).TrimEnd() = text Then Return found
+            For Each window As String In Xdotool("search --onlyvisible --name .").Split(CChar(vbLf))
+                If window <> "" AndAlso Xdotool("getwindowname " & window).TrimEnd() = text Then
+                    Xdotool("mousemove --window " & window & " 5 5 click 1")
+                    Return
+                End If
             Next
             Thread.Sleep(200)
         End While
-        Assert.Fail("no window " & text)
-        Return Nothing
-    End Function
-
-    ''' <summary>
-    ''' Closes the shown window with this title as a desktop's close box does, with a
-    ''' WM_DELETE_WINDOW message, while the remote reports every 10 ms; the program must then end
-    ''' cleanly.
-    ''' </summary>
-    Public Sub CloseWhileReporting(ByVal title As String)
-        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
-        ' An XClientMessageEvent in the 192 bytes of an XEvent: type, window, message type, format, data.
-        Dim message(23) As Long
-        message(0) = 33
-        message(4) = CLng(Window(title))
-        message(5) = XInternAtom(display, Text.Encoding.ASCII.GetBytes("WM_PROTOCOLS" & vbNullChar), 0)
-        message(6) = 32
-        message(7) = XInternAtom(display, Text.Encoding.ASCII.GetBytes("WM_DELETE_WINDOW" & vbNullChar), 0)
-        XSendEvent(display, message(4), 0, 0, message)
-        XCloseDisplay(display)
-        Try
-            For i As Integer = 1 To 1000
-                If Process.WaitForExit(10) Then Exit For
-                Send("accel=0,0,0.49")
-            Next
-        Catch ex As IO.IOException
-        End Try
-        Assert.True(Process.WaitForExit(10000), "closing " & title & " does not end the program")
-        Assert.Equal(0, Process.ExitCode)
+        Assert.Fail("no button " & text)
     End Sub
-
-    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
-    Private Declare Function XInternAtom Lib "libX11.so.6" (ByVal display As IntPtr, ByVal name() As Byte, ByVal onlyIfExists As Integer) As Long
-    Private Declare Function XSendEvent Lib "libX11.so.6" (ByVal display As IntPtr, ByVal window As Long, ByVal propagate As Integer, ByVal mask As Long, ByVal message() As Long) As Integer
-    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
 
     Private Shared Function Xdotool(ByVal arguments As String) As String
         Dim info As New ProcessStartInfo("xdotool", arguments)

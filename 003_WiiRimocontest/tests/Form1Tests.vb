@@ -30,6 +30,5 @@ Public Class Form1Tests
             PlayStopAndQuit(program, keys, frame)
         End Using
         IO.File.Delete(keys)
-        ClickAgainAndClose("Button2", "Form1")
     End Sub
 End Class

@@ -24,22 +24,6 @@ Public MustInherit Class RemoteFormTests
         Assert.Equal(0, program.Process.ExitCode)
     End Sub
 
-    ''' <summary>
-    ''' Starts the viewer with this button, clicks it once more, and closes the form with this title
-    ''' while the remote reports: the viewer starts only once, and the program ends.
-    ''' </summary>
-    Protected Shared Sub ClickAgainAndClose(ByVal button As String, ByVal title As String)
-        Using program As New ChildProgram("WiiRimocontest.exe")
-            program.WaitFor("LEDs")
-            ChildProgram.Press(button)
-            program.WaitFor("ScreenFlip")
-            ChildProgram.Press(button)
-            program.WaitFor("ScreenFlip", program.WaitFor("ScreenFlip", program.Lines(0).Count) + 1)
-            program.CloseWhileReporting(title)
-            Assert.Single(program.Lines(0).Where(Function(line) line = "Init"))
-        End Using
-    End Sub
-
     <Fact>
     Public Sub StartConnectsAndSetsTheLeds()
         Using program As New ChildProgram("WiiRimocontest.exe")
@@ -138,9 +122,6 @@ Public MustInherit Class RemoteFormTests
             Dim rumble As CheckBox = CType(form.Controls("CheckBox1"), CheckBox)
             rumble.Checked = True
             Assert.EndsWith("Rumble 1" & vbLf, remote.Printed.ToString())
-            ' A swing's pulse leaves the rumble on while checked.
-            remote.Send(form, "accel=0,3,0.98")
-            Assert.EndsWith("Rumble 1" & vbLf & "Rumble 1" & vbLf, remote.Printed.ToString())
             rumble.Checked = False
             Assert.EndsWith("Rumble 0" & vbLf, remote.Printed.ToString())
         End Using

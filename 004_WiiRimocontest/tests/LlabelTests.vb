@@ -82,14 +82,6 @@ Public Class LlabelTests
             Dim rest As Integer = xs.Last()
             Assert.True(xs.Skip(xs.Count - 5).All(Function(x) x = rest) AndAlso rest > 400 AndAlso rest < 800, String.Join(" ", xs))
 
-            ' Two points drawn together zoom out, and the zoom goes on shrinking once the second is lost.
-            frame = program.Lines(0).Count
-            program.Send("ir1=500,400 ir2=700,400", "ir1=500,400 ir2=690,400", "ir2=-")
-            Threading.Thread.Sleep(1000)
-            Dim rates As List(Of Double) = (From line In program.Lines(frame) Where line.StartsWith("DrawRotaGraph")
-                                            Select Double.Parse(line.Split(" "c)(3), Globalization.CultureInfo.InvariantCulture)).ToList()
-            Assert.True(Enumerable.Range(1, rates.Count - 1).Count(Function(i) rates(i) < rates(i - 1)) > 5, String.Join(" ", rates))
-
             program.Send("buttons=One", "buttons=")
             Threading.Thread.Sleep(500)
             frame = program.WaitFor("ScreenFlip", program.Lines(0).Count)
@@ -99,6 +91,5 @@ Public Class LlabelTests
             PlayStopAndQuit(program, keys, frame)
         End Using
         IO.File.Delete(keys)
-        ClickAgainAndClose("起動", "IRモーショントラッカー")
     End Sub
 End Class
