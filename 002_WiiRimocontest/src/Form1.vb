@@ -120,7 +120,7 @@ Public Class Form1
 
         '移動平均フィルター
         SQ.Add(CInt(Zt))                                                        '移動平均フィルタ用配列にZtを代入
-        If SQ.Count > 2 Then SQ.RemoveAt(0)                                     'SQ配列のカウントが規定数を超えた場合、先頭の要素を削除（二つ目の要素を先頭へ移す）
+        If SQ.Count > SAMPLE_MAX Then SQ.RemoveAt(0)                            'SQ配列のカウントが規定数を超えた場合、先頭の要素を削除（二つ目の要素を先頭へ移す）
         Dim Zsqt As Integer = 0
         For Each i As Integer In SQ
             Zsqt += i
@@ -140,7 +140,7 @@ Public Class Form1
         'バッテリーパーセンテージ
         Dim Vfloat As Single
         ' This works out to Battery/1.92, so 192 gives 100.00.
-        Vfloat = CSng(4800 * (ws.Battery / 48.0F) / 192.0F)
+        Vfloat = 4800 * (ws.Battery / 48.0F) / 192.0F
         Label5.Text = Vfloat.ToString("F")
 
     End Sub
