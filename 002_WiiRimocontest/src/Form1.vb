@@ -73,17 +73,17 @@ Public Class Form1
             End If
 
             ' Index 0 is unused, so indexes 1 to 4 match LED 1 to 4.
-            Dim CStateN(4) As Boolean
+            Dim LEDFlag(4) As Boolean
             For i As Integer = 1 To 4
                 If i = LEDState Then
-                    CStateN(i) = True
+                    LEDFlag(i) = True
                 Else
-                    CStateN(i) = False
+                    LEDFlag(i) = False
                 End If
             Next i
 
             ' LED の点灯
-            wm.SetLEDs(CStateN(1), CStateN(2), CStateN(3), CStateN(4))
+            wm.SetLEDs(LEDFlag(1), LEDFlag(2), LEDFlag(3), LEDFlag(4))
 
             '振動の設定
             wm.SetRumble(True)
