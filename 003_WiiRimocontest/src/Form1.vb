@@ -317,8 +317,8 @@ Partial Public Class Form1
         Button2.Enabled = False
         Dx_Init()
         Dx_ChangeWindowMode(0)
-        Dx_SetDrawScreen(-2)
-        Dx_SetDrawBlendMode(0, 128)
+        Dx_SetDrawScreen(DX_SCREEN_BACK)
+        Dx_SetDrawBlendMode(DX_BLENDMODE_NOBLEND, 128)
 
 
         '画像ロード
@@ -328,7 +328,7 @@ Partial Public Class Form1
         Dim Frontarm As Integer = Dx_LoadGraph("front.png")
         Dim Sidearm As Integer = Dx_LoadGraph("side.png")
 
-        Dx_ChangeFontType(3)
+        Dx_ChangeFontType(DX_FONTTYPE_ANTIALIASING_EDGE)
         Dx_SetFontSize(25)
 
         While Not IsDisposed
@@ -360,16 +360,16 @@ Partial Public Class Form1
             Dx_WaitTimer(25)
 
             'キー操作
-            If Dx_CheckHitKey(16) = 1 Then
+            If Dx_CheckHitKey(DX_KEY_INPUT_Q) = 1 Then
                 End
             End If
 
             '音楽操作
-            If Dx_CheckHitKey(25) = 1 Then
-                Dx_PlayMusic("test.mp3", 1)
+            If Dx_CheckHitKey(DX_KEY_INPUT_P) = 1 Then
+                Dx_PlayMusic("test.mp3", DX_PLAYTYPE_BACK)
             End If
 
-            If Dx_CheckHitKey(31) = 1 Then
+            If Dx_CheckHitKey(DX_KEY_INPUT_S) = 1 Then
                 Dx_StopMusic()
             End If
         End While

@@ -260,7 +260,7 @@ Public Class Llabel
         ' never shown.
         DxLib_VB.Dx_SetDrawScreen(DxLib_VB.DX_SCREEN_BACK)
 
-        DxLib_VB.Dx_SetDrawBlendMode(0, 128)
+        DxLib_VB.Dx_SetDrawBlendMode(DxLib_VB.DX_BLENDMODE_NOBLEND, 128)
 
         '描画するグラフィックハンドル
         Dim HGraph
@@ -273,7 +273,7 @@ Public Class Llabel
         '画像データを代入
         HGraph = SprHandle
 
-        DxLib_VB.Dx_ChangeFontType(3)
+        DxLib_VB.Dx_ChangeFontType(DxLib_VB.DX_FONTTYPE_ANTIALIASING_EDGE)
         DxLib_VB.Dx_SetFontSize(25)
 
         ' This loop runs on the form's thread until the form is closed. DoEvents keeps the form and
@@ -376,15 +376,15 @@ Public Class Llabel
             DxLib_VB.Dx_WaitTimer(25)
 
             ' End stops the whole process, not just the viewer.
-            If DxLib_VB.Dx_CheckHitKey(16) = 1 Then
+            If DxLib_VB.Dx_CheckHitKey(DxLib_VB.DX_KEY_INPUT_Q) = 1 Then
                 End
             End If
 
-            If DxLib_VB.Dx_CheckHitKey(25) = 1 Then
-                DxLib_VB.Dx_PlayMusic("test.mp3", 1)
+            If DxLib_VB.Dx_CheckHitKey(DxLib_VB.DX_KEY_INPUT_P) = 1 Then
+                DxLib_VB.Dx_PlayMusic("test.mp3", DxLib_VB.DX_PLAYTYPE_BACK)
             End If
 
-            If DxLib_VB.Dx_CheckHitKey(31) = 1 Then
+            If DxLib_VB.Dx_CheckHitKey(DxLib_VB.DX_KEY_INPUT_S) = 1 Then
                 DxLib_VB.Dx_StopMusic()
             End If
 
