@@ -331,20 +331,12 @@ Public Class Llabel
             DxLib_VB.Dx_DrawRotaGraph(ImagePos.X, ImagePos.Y, imageZoom, ImageRotate, HGraph, 0, 0)
 
             If wm.WiimoteState.ButtonState.B Then
-                Dim x As Integer
-                Dim y As Integer
-                x = 20
-                y = 20
                 ' The angle is padded to two digits, so 5 shows as "05".
-                DxLib_VB.Dx_DrawString(x, y, "ただいま " & rotateDeg.ToString("00") & " 度♪", DxLib_VB.Dx_RGB(255, 255, 255))
+                DxLib_VB.Dx_DrawString(20, 20, "ただいま " & rotateDeg.ToString("00") & " 度♪", DxLib_VB.Dx_RGB(255, 255, 255))
             End If
 
             If wm.WiimoteState.ButtonState.A Then
-                Dim x As Integer
-                Dim y As Integer
-                x = 20
-                y = 50
-                DxLib_VB.Dx_DrawString(x, y, "巫女♪", DxLib_VB.Dx_RGB(255, 64, 64))
+                DxLib_VB.Dx_DrawString(20, 50, "巫女♪", DxLib_VB.Dx_RGB(255, 64, 64))
             End If
 
             ' PlayMovieToGraph is called again on every frame while Home is held.
