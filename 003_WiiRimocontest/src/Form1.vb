@@ -234,9 +234,7 @@ Partial Public Class Form1
                 outputFlag(3) = True
             End If
 
-            ' tmpiia is already a whole number, so the "00" round trip keeps the value: -7 becomes
-            ' "-07" and then -7.
-            rP = CInt(tmpiia.ToString("00"))
+            rP = CInt(tmpiia)
 
             'ロールについて
             tmpiia = zeroAngleAcc
@@ -256,7 +254,7 @@ Partial Public Class Form1
                 outputFlag(1) = True
             End If
 
-            rR = CInt(tmpiia.ToString("00"))
+            rR = CInt(tmpiia)
 
         Catch ex As Exception
         End Try
